@@ -1,0 +1,65 @@
+Imports System.IO
+Imports System.Reflection
+
+Public Enum LOG_TYPE
+    INFORMATION = 1
+    ERROR_NORMAL = 2
+    ERROR_CRITICAL = 3
+    ERROR_CRASH = 4
+End Enum
+
+Module mdlGeneral
+    Private _bEnableServiceLog As Boolean = True
+    Private _LastLogSettingChecked As Date = Date.MinValue
+    Public ReadOnly Property EnableServiceLog() As Boolean
+        Get
+            If _LastLogSettingChecked = Date.MinValue Or _LastLogSettingChecked.AddMinutes(10) > Date.Now Then
+                _LastLogSettingChecked = Date.Now
+                Dim sql As String = "Select bEnableServiceLog From Options"
+                Dim t As DataTable = ExecuteQuery(sql)
+
+                If t.Rows.Count = 0 Then
+                    Return _bEnableServiceLog
+                Else
+                    Return _bEnableServiceLog
+                End If
+            End If
+
+            Return _bEnableServiceLog
+        End Get
+    End Property
+    ''' <summary>
+    ''' Frame 1 is the method that called this one. Its name and the entry type are appended, e.g.
+    ''' "Service Stopped. [OnStop][INFORMATION]".
+    ''' </summary>
+    Public Sub AddServiceLog(ByVal entryType As LOG_TYPE, ByVal logText As String)
+        If EnableServiceLog = False Then Exit Sub
+
+        Dim lno As Integer = -1
+        Dim f As String = ""
+        Dim m As String = ""
+
+        Dim st As New System.Diagnostics.StackTrace(True)
+        Dim sf As System.Diagnostics.StackFrame = st.GetFrame(1)
+        Dim mi As System.Reflection.MethodInfo = sf.GetMethod
+        m = mi.Name
+        lno = sf.GetFileLineNumber
+        f = sf.GetFileName
+
+        If m Is Nothing Then m = ""
+        If f Is Nothing Then f = ""
+
+        AddServiceLog(logText & " [" & m & "][" & entryType.ToString & "]")
+    End Sub
+
+    ''' <summary>
+    ''' Appends one line to ServiceLog.txt in the application base directory. The file is opened and
+    ''' closed for every line.
+    ''' </summary>
+    Private Sub AddServiceLog(ByVal logText As String)
+        Dim w As New StreamWriter(AppDomain.CurrentDomain.BaseDirectory & "ServiceLog.txt", True)
+        w.WriteLine(Date.Now & " : " & logText)
+        w.Close()
+    End Sub
+
+End Module
