@@ -48,7 +48,7 @@ Partial Public Class frmfAbout
     Private Sub CheckLicense()
         ' And evaluates both sides, so ValidateLicenseKey runs even for trial versions; both
         ' conditions must hold to show the owner.
-        If _License.IsTrialVersion = False And ValidateLicenseKey() = True Then
+        If _License.IsTrialVersion = False And LicenseManager.ValidateLicenseKey() = True Then
             btnRegister.Visible = False
             lblRegTo.Text = "Registered to " & _License.LicenseToName
             ' Resets the color because the trial branch may have turned it red on an earlier
