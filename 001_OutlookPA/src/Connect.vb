@@ -72,7 +72,7 @@ Public Class Connect : Implements Extensibility.IDTExtensibility2
             Dim params() As Object
             Dim typ As Type = addInInst.GetType
             ' The ProgId is read from the add-in instance. If this fails, ProgId stays empty.
-            Dim objProgId As Object = typ.InvokeMember("ProgID", Reflection.BindingFlags.GetProperty Or Reflection.BindingFlags.GetField Or Reflection.BindingFlags.Public, Nothing, addInInst, params)
+            Dim objProgId As Object = typ.InvokeMember("ProgID", Reflection.BindingFlags.GetProperty Or Reflection.BindingFlags.GetField Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance, Nothing, addInInst, params)
             ProgId = CStr(objProgId)
         Catch ex As Exception
             AddToLog(LOG_TYPE.INFORMATION, "Exception in Getting ProgId: " & ex.Message, Nothing)

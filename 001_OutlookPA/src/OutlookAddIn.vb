@@ -162,6 +162,11 @@ Public Class MyAxHost
     End Sub
 
     Public Shared Function IPictureDisp(ByVal Image As System.Drawing.Image) As stdole.IPictureDisp
-        Return CType(GetIPictureDispFromPicture(Image), stdole.IPictureDisp)
+        Try
+            Return CType(GetIPictureDispFromPicture(Image), stdole.IPictureDisp)
+        Catch ex As NotImplementedException
+            ' No COM on this platform: the button keeps no face picture.
+            Return Nothing
+        End Try
     End Function
 End Class

@@ -45,7 +45,7 @@ Namespace Microsoft.Office.Core
             Dim bar As New CommandBar(CStr(Name))
             bars.Add(bar)
             host.Controls.Add(bar.Strip)
-            bar.Strip.BringToFront()
+            bar.Strip.SendToBack()
             Return bar
         End Function
     End Class
