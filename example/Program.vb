@@ -4,7 +4,7 @@
 Imports Extensibility
 Imports Microsoft.Office.Interop.Outlook
 
-Module Program
+Public Module Program
     <STAThread()>
     Sub Main(ByVal args As String())
         Dim app As New Application
@@ -13,12 +13,20 @@ Module Program
             mail.Subject = subject
             mail.Save()
         Next
+        Dim connect As OutlookPA.Connect = LoadAddIn(app)
+        app.ActiveExplorer.Display()
+        connect.OnDisconnection(ext_DisconnectMode.ext_dm_HostShutdown, New Object() {})
+    End Sub
+
+    ''' <summary>
+    ''' Registers the add-in's COMAddIn with Outlook and connects the add-in, as Outlook does at its
+    ''' start.
+    ''' </summary>
+    Public Function LoadAddIn(ByVal app As Application) As OutlookPA.Connect
         Dim addIn As New Microsoft.Office.Core.COMAddIn("OutlookPA.Connect")
         app.COMAddIns.Add(addIn)
-        Dim custom As Array = New Object() {}
         Dim connect As New OutlookPA.Connect
-        connect.OnConnection(app, ext_ConnectMode.ext_cm_Startup, addIn, custom)
-        app.ActiveExplorer.Display()
-        connect.OnDisconnection(ext_DisconnectMode.ext_dm_HostShutdown, custom)
-    End Sub
+        connect.OnConnection(app, ext_ConnectMode.ext_cm_Startup, addIn, New Object() {})
+        Return connect
+    End Function
 End Module

@@ -26,6 +26,10 @@ Public Class PAMails
     End Property
 
     Public Sub SendReminderMails()
+        ' Options "Enable reminder mails" switched off: nothing is sent. With no Options row it is on.
+        Dim options As DataTable = ExecuteQuery("Select bEnableReminderMails From Options")
+        If options.Rows.Count > 0 AndAlso Not CBool(options.Rows(0)("bEnableReminderMails")) Then Return
+
         ' Jet reads #...# date literals as month/day/year, so the invariant culture and the MM/dd
         ' pattern keep this filter correct under any regional setting. A NULL ReminderSent counts
         ' as unsent.

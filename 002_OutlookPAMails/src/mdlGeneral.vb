@@ -13,7 +13,7 @@ Module mdlGeneral
     Private _LastLogSettingChecked As Date = Date.MinValue
     Public ReadOnly Property EnableServiceLog() As Boolean
         Get
-            If _LastLogSettingChecked = Date.MinValue Or _LastLogSettingChecked.AddMinutes(10) > Date.Now Then
+            If _LastLogSettingChecked = Date.MinValue Or _LastLogSettingChecked.AddMinutes(10) < Date.Now Then
                 _LastLogSettingChecked = Date.Now
                 Dim sql As String = "Select bEnableServiceLog From Options"
                 Dim t As DataTable = ExecuteQuery(sql)
@@ -21,6 +21,7 @@ Module mdlGeneral
                 If t.Rows.Count = 0 Then
                     Return _bEnableServiceLog
                 Else
+                    _bEnableServiceLog = CBool(t.Rows(0)("bEnableServiceLog"))
                     Return _bEnableServiceLog
                 End If
             End If
