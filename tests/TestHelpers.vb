@@ -31,6 +31,7 @@ Public MustInherit Class TestBase
         End Using
         File.Delete(Path.Combine(Folder, "AddinLog.txt"))
         bEnableLog = True
+        StartTrial(0)
     End Sub
 
     Protected Shared Function Rows(ByVal sql As String) As DataRowCollection
@@ -77,6 +78,11 @@ Public MustInherit Class TestBase
             System.Windows.Forms.Application.DoEvents()
             Threading.Thread.Sleep(20)
         Next
+    End Sub
+
+    Protected Shared Sub CloseWindow(ByVal title As String)
+        Application.OpenForms.Cast(Of Form)().First(Function(form) form.Text = title).Close()
+        Application_DoEvents()
     End Sub
 
     Protected Shared Function Button(ByVal bars As Microsoft.Office.Core.CommandBars, ByVal bar As String, ByVal tag As String) As Microsoft.Office.Core.CommandBarButton

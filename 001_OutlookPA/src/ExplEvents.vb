@@ -4,7 +4,7 @@ Imports Office = Microsoft.Office.Core
 
 ''' <summary>
 ''' Wires reminder buttons into Outlook item windows. A mail window gets Add/Edit and Remove
-''' Reminder, and an appointment window gets View Message.
+''' Reminder and Add/Edit Comments, and an appointment window gets View Message.
 ''' </summary>
 Public Class ExplEvents
 #Region "Local Declarations"
@@ -16,11 +16,13 @@ Public Class ExplEvents
     Private WithEvents oBtnShowMessage As Office.CommandBarButton
     Private WithEvents oBtnReminder As Office.CommandBarButton
     Private WithEvents oBtnRemoveReminder As Office.CommandBarButton
+    Private WithEvents oBtnComments As Office.CommandBarButton
 #End Region
 
 #Region "Caption Constants"
     Const REMOVE_REMINDER_BUTTON_TEXT As String = "Remove Reminder"
     Const REMINDERS_BUTTON_TEXT As String = "Add/Edit Reminder"
+    Const COMMENTS_BUTTON_TEXT As String = "Add/Edit Comments"
 
     Const SHOW_MESSAGE_BUTTON_TEXT As String = "View Message"
 #End Region
@@ -70,6 +72,7 @@ Public Class ExplEvents
                 ' or the lookup misses and a second button is added.
                 oBtnReminder = m_objInspector.CommandBars.Item("Standard").FindControl(1, , "OutlookPA.MessgaeWindow.Add/Edit Reminder")
                 oBtnRemoveReminder = m_objInspector.CommandBars.Item("Standard").FindControl(1, , "OutlookPA.MessgaeWindow.Remove Reminder")
+                oBtnComments = m_objInspector.CommandBars.Item("Standard").FindControl(1, , "OutlookPA.MessgaeWindow.Add/Edit Comments")
 
                 If oBtnReminder Is Nothing Then
                     ' Type 1 is a plain button. The final True adds it as temporary, so it is not
@@ -81,6 +84,10 @@ Public Class ExplEvents
                     oBtnRemoveReminder = m_objInspector.CommandBars.Item("Standard").Controls.Add(1, , , , True)
                 End If
 
+                If oBtnComments Is Nothing Then
+                    oBtnComments = m_objInspector.CommandBars.Item("Standard").Controls.Add(1, , , , True)
+                End If
+
                 With oBtnRemoveReminder
                     Call SetButtonProps(oBtnRemoveReminder, REMOVE_REMINDER_BUTTON_TEXT, "OutlookPA.MessgaeWindow.Remove Reminder")
                 End With
@@ -88,6 +95,8 @@ Public Class ExplEvents
                 With oBtnReminder
                     Call SetButtonProps(oBtnReminder, REMINDERS_BUTTON_TEXT, "OutlookPA.MessgaeWindow.Add/Edit Reminder")
                 End With
+
+                Call SetButtonProps(oBtnComments, COMMENTS_BUTTON_TEXT, "OutlookPA.MessgaeWindow.Add/Edit Comments")
 
             Catch ex As Exception
                 ' The item is not a mail, so it is tried as an appointment. Any failure here is
@@ -130,6 +139,10 @@ Public Class ExplEvents
 
             If Not oBtnRemoveReminder Is Nothing Then
                 oBtnRemoveReminder.Delete()
+            End If
+
+            If Not oBtnComments Is Nothing Then
+                oBtnComments.Delete()
             End If
 
         Catch ex As Exception
@@ -217,6 +230,35 @@ Public Class ExplEvents
             frmNewReminder.Dispose()
         Catch ex As Exception
             AddToLog(LOG_TYPE.ERROR_CRITICAL, "Exception at oBtnReminder: " + ex.Message, Nothing)
+        End Try
+
+    End Sub
+
+    Private Sub oBtnComments_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, _
+                                ByRef CancelDefault As Boolean) Handles oBtnComments.Click
+
+        Try
+            If _License.TrialExpired Then
+                ShowTrialExpiredForm()
+                Exit Sub
+            End If
+
+            If m_CurrentItem Is Nothing Then
+                Exit Sub
+            End If
+            Dim moInfo As New MailMessageInfo
+            moInfo.MessageId = m_CurrentItem.EntryID
+            moInfo.Subject = m_CurrentItem.Subject
+
+            ' Both must be set before the form shows, since its Load reads msgInfo.
+            Dim frmComments As New frmAddComments
+            frmComments.msgInfo = moInfo
+            frmComments.m_MailItem = m_CurrentItem
+
+            frmComments.ShowDialog()
+            frmComments.Dispose()
+        Catch ex As Exception
+            AddToLog(LOG_TYPE.ERROR_CRITICAL, "Exception at oBtnComments: " + ex.Message, Nothing)
         End Try
 
     End Sub

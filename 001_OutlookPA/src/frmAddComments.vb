@@ -107,6 +107,7 @@ Partial Public Class frmAddComments
 
         Dim sql As String = "Delete From Comments Where CommentId=" & Me._CommentId
         DataHandler.ExecuteNonQuery(sql, "")
+        RemoveUserProperty(m_MailItem, USER_PROPERTY_COMMENTS)
 
         MsgBox("Comments Removed from message.", MsgBoxStyle.Information)
         Me.Close()

@@ -101,11 +101,12 @@ Module mdlGeneral
 
     Public Function TimeStringFromDate(ByVal dt As Date) As String
         Dim sTime As String
-        ' Hours above 12 lose 12 and the minutes are not padded: 14:05 gives "2:5 PM".
+        ' Hours above 12 lose 12, hours before noon are AM, and the minutes are not padded: 14:05
+        ' gives "2:5 PM", 9:30 gives "9:30 AM".
         If (dt.Hour > 12) Then
             sTime = dt.Hour - 12 & ":" & dt.Minute & " PM"
         Else
-            sTime = dt.Hour & ":" & dt.Minute & " PM"
+            sTime = dt.Hour & ":" & dt.Minute & IIf(dt.Hour = 12, " PM", " AM")
         End If
 
         Return sTime

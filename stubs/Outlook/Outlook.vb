@@ -1,7 +1,8 @@
 ' Stand-in for Outlook itself (Microsoft.Office.Interop.Outlook), the host program that loads the
 ' add-in. Only the members the add-in calls: items live in a small in-memory store and get an
 ' EntryID when saved; the explorer window lists them, and opening one shows its item window
-' (inspector), raising NewInspector, then Activate, and Close when it closes.
+' (inspector), raising NewInspector, then Activate when it shows and whenever it is activated, and
+' Close when it closes.
 Imports Microsoft.Office.Core
 
 Namespace Microsoft.Office.Interop.Outlook
@@ -219,7 +220,7 @@ Namespace Microsoft.Office.Interop.Outlook
         Friend Sub Open(ByVal inspector As Inspector)
             items.Add(inspector)
             RaiseEvent NewInspector(inspector)
-            AddHandler inspector.Window.Activated, Sub() Active = inspector
+            AddHandler inspector.Activate, Sub() Active = inspector
             AddHandler inspector.Window.FormClosed,
                 Sub()
                     items.Remove(inspector)
@@ -246,6 +247,7 @@ Namespace Microsoft.Office.Interop.Outlook
             Window.Controls.Add(view)
             CommandBars = New CommandBars(Window)
             AddHandler item.App.StoreChanged, AddressOf ShowItem
+            AddHandler Window.Shown, Sub() RaiseEvent Activate()
             AddHandler Window.Activated, Sub() RaiseEvent Activate()
             AddHandler Window.FormClosed,
                 Sub()

@@ -1,0 +1,185 @@
+Imports Outlook = Microsoft.Office.Interop.Outlook
+
+''' <summary>
+''' The add-in in Outlook: its start (J1) and its item-window buttons (J9 to J12).
+''' </summary>
+Public Class OutlookTests
+    Inherits TestBase
+
+    Private Const ADD_REMINDER As String = "OutlookPA.MessgaeWindow.Add/Edit Reminder"
+    Private Const REMOVE_REMINDER As String = "OutlookPA.MessgaeWindow.Remove Reminder"
+    Private Const VIEW_MESSAGE As String = "OutlookPA.ShowMessage.View Message"
+
+    <Fact>
+    Public Sub ConnectAddsTheToolbarAndStartsTheTrial()
+        Microsoft.Win32.Registry.ClassesRoot.DeleteSubKeyTree(RegistryManager.REGISTRY_ROOT, False)
+        Dim app As Outlook.Application = StartOutlook()
+
+        Dim bar As Microsoft.Office.Core.CommandBar = app.ActiveExplorer.CommandBars.Item("Outlook PA")
+        Assert.True(bar.Visible)
+        For Each button As String() In {({"Manage Reminders", "OutlookPA.ManageReminders"}), ({"Options", "OutlookPA.Options"}), ({"About", "OutlookPA.About"})}
+            Assert.Equal(button(0), bar.FindControl(, , button(1)).Caption)
+            Assert.Equal("!<OutlookPA.Connect>", bar.FindControl(, , button(1)).OnAction)
+        Next
+        Assert.IsType(Of OutlookPA.Connect)(app.COMAddIns.Item("OutlookPA.Connect").Object)
+        Assert.True(_License.IsTrialVersion)
+        Assert.Equal(Date.Today.AddDays(14), _License.TrialExpireDate.Date)
+        Assert.DoesNotContain("ERROR", IO.File.ReadAllText(IO.Path.Combine(Folder, "AddinLog.txt")))
+    End Sub
+
+    <Fact>
+    Public Sub AddinLogFollowsOptionsAndIsMovedAsideWhenFull()
+        DataHandler.ExecuteNonQuery("INSERT INTO Options(bEnableReminderMails, bEnableServiceLog, bEnableAddInLog) Values(1, 0, 0)")
+        StartOutlook()
+        Assert.False(IO.File.Exists(IO.Path.Combine(Folder, "AddinLog.txt")))
+
+        bEnableLog = True
+        IO.File.WriteAllText(IO.Path.Combine(Folder, "AddinLog_1.txt"), "")
+        IO.File.WriteAllText(IO.Path.Combine(Folder, "AddinLog.txt"), New String("x"c, MAX_LOG_SIZE))
+        AddToLog(LOG_TYPE.INFORMATION, "one line too many")
+        Assert.True(IO.File.ReadAllText(IO.Path.Combine(Folder, "AddinLog_2.txt")).Contains("one line too many"))
+        Assert.False(IO.File.Exists(IO.Path.Combine(Folder, "AddinLog.txt")))
+        IO.File.Delete(IO.Path.Combine(Folder, "AddinLog_1.txt"))
+        IO.File.Delete(IO.Path.Combine(Folder, "AddinLog_2.txt"))
+    End Sub
+
+    <Fact>
+    Public Sub MailWindowsGetReminderButtonsUntilTheyClose()
+        Dim app As Outlook.Application = StartOutlook()
+        Dim window As Outlook.Inspector = Open(app, NewMail(app, "Quarterly report"))
+
+        Assert.Equal("Add/Edit Reminder", Button(window.CommandBars, "Standard", ADD_REMINDER).Caption)
+        Assert.Equal("Remove Reminder", Button(window.CommandBars, "Standard", REMOVE_REMINDER).Caption)
+        CloseWindow("Quarterly report - Message")
+        Assert.Null(Button(window.CommandBars, "Standard", ADD_REMINDER))
+        Assert.Null(Button(window.CommandBars, "Standard", REMOVE_REMINDER))
+    End Sub
+
+    Private Shared Function FillReminder(ByVal subject As String, ByVal day As Date, ByVal time As String) As Action(Of Form)
+        Return Sub(f)
+                   Dim form As frmAddReminder = f
+                   form.txtTitle.Text = subject
+                   form.dtDate.Value = day
+                   form.dtEnd.Value = day
+                   form.cmbTime.Text = time
+                   form.cmbTimeEnd.Text = time
+                   form.btnSave.PerformClick()
+               End Sub
+    End Function
+
+    Private Shared Function ReadReminder(ByVal shown As List(Of String)) As Action(Of Form)
+        Return Sub(f)
+                   Dim form As frmAddReminder = f
+                   shown.AddRange({form.txtTitle.Text, form.cmbTime.Text, form.lblSavedOn.Text})
+                   form.Close()
+               End Sub
+    End Function
+
+    <Fact>
+    Public Sub AddEditReminderWritesAppointmentRowAndMailProperties()
+        Dim app As Outlook.Application = StartOutlook()
+        Dim mail As Outlook.MailItem = NewMail(app, "Quarterly report")
+        Dim window As Outlook.Inspector = Open(app, mail)
+        Using dialogs As New Dialogs(FillReminder("Call the bank", Date.Today, "9:00 AM"))
+            Button(window.CommandBars, "Standard", ADD_REMINDER).Execute()
+            Assert.Contains("Reminder Saved successfully.", dialogs.Texts)
+        End Using
+
+        Dim row As DataRow = Rows("Select * From Reminders")(0)
+        Assert.Equal(mail.EntryID, row("MessageId"))
+        Dim appointment As Outlook.AppointmentItem = AppointmentItemFromEntryId(row("EntryID"))
+        Assert.Equal("Call the bank", appointment.Subject)
+        Assert.Equal(Date.Today.AddHours(9), appointment.Start)
+        Assert.Equal("Call the bank On " & Date.Today.ToShortDateString & " 9:00 AM, Active", mail.UserProperties.Find(USER_PROPERTY_REMINDER).Value)
+
+        ' An edit that moves a sent reminder into the future clears its sent flags.
+        DataHandler.ExecuteNonQuery("UPDATE Reminders SET ReminderSent=1")
+        Using New Dialogs(FillReminder("Call the bank again", Date.Today.AddDays(1), "10:00 AM"))
+            Button(window.CommandBars, "Standard", ADD_REMINDER).Execute()
+        End Using
+        row = Rows("Select * From Reminders")(0)
+        Assert.Equal(1, Rows("Select * From Reminders").Count)
+        Assert.Equal(DBNull.Value, row("ReminderSent"))
+        Assert.Equal(appointment.EntryID, row("EntryID"))
+        Assert.Equal(Date.Today.AddDays(1).AddHours(10), appointment.Start)
+
+        Dim shown As New List(Of String)
+        Using New Dialogs(ReadReminder(shown))
+            Button(window.CommandBars, "Standard", ADD_REMINDER).Execute()
+        End Using
+        Assert.Equal("Call the bank again", shown(0))
+        Assert.Contains("Updated On: ", shown(2))
+    End Sub
+
+    <Theory>
+    <InlineData("9:30 AM")>
+    <InlineData("12:30 PM")>
+    <InlineData("2:30 PM")>
+    Public Sub ReopenedReminderShowsTheTimeItWasSavedFor(ByVal time As String)
+        Dim app As Outlook.Application = StartOutlook()
+        Dim window As Outlook.Inspector = Open(app, NewMail(app, "Quarterly report"))
+        Dim shown As New List(Of String)
+        Using New Dialogs(FillReminder("Call", Date.Today, time), Sub(f) f.Close(), ReadReminder(shown))
+            Button(window.CommandBars, "Standard", ADD_REMINDER).Execute()
+            Button(window.CommandBars, "Standard", ADD_REMINDER).Execute()
+        End Using
+        Assert.Equal(time, shown(1))
+    End Sub
+
+    <Fact>
+    Public Sub RemoveReminderDeletesAppointmentRowAndProperties()
+        Dim app As Outlook.Application = StartOutlook()
+        Dim mail As Outlook.MailItem = NewMail(app, "Quarterly report")
+        Dim window As Outlook.Inspector = Open(app, mail)
+        Using dialogs As New Dialogs()
+            Button(window.CommandBars, "Standard", REMOVE_REMINDER).Execute()
+            Assert.Equal({"There is no reminder for this message."}, dialogs.Texts)
+        End Using
+        Using New Dialogs(FillReminder("Call the bank", Date.Today, "9:00 AM"))
+            Button(window.CommandBars, "Standard", ADD_REMINDER).Execute()
+        End Using
+        Dim appointmentId As String = Rows("Select * From Reminders")(0)("EntryID")
+
+        Using dialogs As New Dialogs(Dialogs.Press("No"))
+            Button(window.CommandBars, "Standard", REMOVE_REMINDER).Execute()
+        End Using
+        Assert.Equal(1, Rows("Select * From Reminders").Count)
+        Using dialogs As New Dialogs(Dialogs.Press("Yes"))
+            Button(window.CommandBars, "Standard", REMOVE_REMINDER).Execute()
+            Assert.Contains("Reminder has been removed from this mail.", dialogs.Texts)
+        End Using
+        Assert.Equal(0, Rows("Select * From Reminders").Count)
+        Assert.Null(AppointmentItemFromEntryId(appointmentId))
+        Assert.Null(mail.UserProperties.Find(USER_PROPERTY_REMINDER))
+        Assert.Null(mail.UserProperties.Find(USER_PROPERTY_COMMENTS))
+    End Sub
+
+    <Fact>
+    Public Sub ViewMessageShowsTheReminderMailOrSaysWhyNot()
+        Dim app As Outlook.Application = StartOutlook()
+        Dim mail As Outlook.MailItem = NewMail(app, "Quarterly report")
+        Open(app, mail)
+        Using New Dialogs(FillReminder("Call the bank", Date.Today, "9:00 AM"))
+            Button(app.ActiveInspector.CommandBars, "Standard", ADD_REMINDER).Execute()
+        End Using
+        Dim appointment As Outlook.AppointmentItem = AppointmentItemFromEntryId(Rows("Select * From Reminders")(0)("EntryID"))
+        Dim window As Outlook.Inspector = Open(app, appointment)
+
+        Button(window.CommandBars, "Standard", VIEW_MESSAGE).Execute()
+        Application_DoEvents()
+        Assert.Same(mail, app.ActiveInspector.CurrentItem)
+
+        mail.Delete()
+        Using dialogs As New Dialogs()
+            Button(window.CommandBars, "Standard", VIEW_MESSAGE).Execute()
+            Assert.Contains("The item might have been deleted.", dialogs.Texts(0))
+        End Using
+        Dim loose As Outlook.AppointmentItem = app.CreateItem(Outlook.OlItemType.olAppointmentItem)
+        loose.Save()
+        window = Open(app, loose)
+        Using dialogs As New Dialogs()
+            Button(window.CommandBars, "Standard", VIEW_MESSAGE).Execute()
+            Assert.Equal({"There is no mail item associated with this reminder."}, dialogs.Texts)
+        End Using
+    End Sub
+End Class
