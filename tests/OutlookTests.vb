@@ -1,7 +1,7 @@
 Imports Outlook = Microsoft.Office.Interop.Outlook
 
 ''' <summary>
-''' The add-in in Outlook: its start (J1) and its item-window buttons (J9 to J12).
+''' The add-in in Outlook: its start (J1) and its item-window buttons (J9 to J12, J14).
 ''' </summary>
 Public Class OutlookTests
     Inherits TestBase
@@ -181,5 +181,45 @@ Public Class OutlookTests
             Button(window.CommandBars, "Standard", VIEW_MESSAGE).Execute()
             Assert.Equal({"There is no mail item associated with this reminder."}, dialogs.Texts)
         End Using
+    End Sub
+    Private Shared Function SaveComments(ByVal text As String) As Action(Of Form)
+        Return Sub(f)
+                   Dim form As frmAddComments = f
+                   form.txtComments.Text = text
+                   form.btnSave.PerformClick()
+               End Sub
+    End Function
+
+    <Fact>
+    Public Sub CommentsAreAddedEditedAndRemovedWithTheMailProperty()
+        Dim app As Outlook.Application = StartOutlook()
+        Dim mail As Outlook.MailItem = NewMail(app, "Quarterly report")
+        Dim comments As Microsoft.Office.Core.CommandBarButton = Button(Open(app, mail).CommandBars, "Standard", "OutlookPA.MessgaeWindow.Add/Edit Comments")
+        Using dialogs As New Dialogs(Sub(f)
+                                         SaveComments("")(f)
+                                         SaveComments("Ask about Q3")(f)
+                                     End Sub)
+            comments.Execute()
+            Assert.Equal("Add some comments before saving", dialogs.Texts(1))
+        End Using
+        Assert.Equal("Ask about Q3", mail.UserProperties.Find(USER_PROPERTY_COMMENTS).Value)
+        Assert.Equal(DBNull.Value, Rows("Select * From Comments")(0)("UpdatedOn"))
+
+        Using New Dialogs(SaveComments("Ask about Q4"))
+            comments.Execute()
+        End Using
+        Assert.Equal("Ask about Q4", Rows("Select * From Comments")(0)("Comments"))
+        Assert.Equal("Ask about Q4", mail.UserProperties.Find(USER_PROPERTY_COMMENTS).Value)
+
+        Dim shown As String = ""
+        Using New Dialogs(Sub(f)
+                              shown = CType(f, frmAddComments).lblUpdatedOn.Text
+                              CType(f, frmAddComments).btnRemove.PerformClick()
+                          End Sub, Dialogs.Press("Yes"))
+            comments.Execute()
+        End Using
+        Assert.Contains("Updated On: ", shown)
+        Assert.Equal(0, Rows("Select * From Comments").Count)
+        Assert.Null(mail.UserProperties.Find(USER_PROPERTY_COMMENTS))
     End Sub
 End Class

@@ -115,7 +115,14 @@ Public Class Dialogs
             seen.Add(form)
             Texts.Add(TextOf(form))
             Dim handler As Action(Of Form) = If(handlers.Count > 0, handlers.Dequeue(), Sub(f) f.Close())
-            form.BeginInvoke(handler, form)
+            form.BeginInvoke(New MethodInvoker(Sub()
+                                                   Try
+                                                       handler(form)
+                                                   Catch ex As Exception
+                                                       Texts.Add("Handler failed: " & ex.Message)
+                                                       form.Close()
+                                                   End Try
+                                               End Sub))
             Exit For
         Next
     End Sub
