@@ -85,6 +85,10 @@ Public MustInherit Class TestBase
         Application_DoEvents()
     End Sub
 
+    Protected Shared Sub ClickLink(ByVal link As LinkLabel)
+        link.GetType().GetMethod("OnLinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(link, {New LinkLabelLinkClickedEventArgs(link.Links(0))})
+    End Sub
+
     Protected Shared Function Button(ByVal bars As Microsoft.Office.Core.CommandBars, ByVal bar As String, ByVal tag As String) As Microsoft.Office.Core.CommandBarButton
         Return bars.Item(bar).FindControl(, , tag)
     End Function
@@ -147,5 +151,70 @@ Public Class Dialogs
 
     Public Sub Dispose() Implements IDisposable.Dispose
         timer.Dispose()
+    End Sub
+End Class
+
+''' <summary>
+''' A listening SMTP peer on 127.0.0.1 that keeps the messages it is given, or refuses every
+''' recipient.
+''' </summary>
+Public Class SmtpPeer
+    Implements IDisposable
+    Private ReadOnly listener As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+    Private ReadOnly refuse As Boolean
+    Public ReadOnly Messages As New List(Of String)
+
+    Public Sub New(Optional ByVal refuse As Boolean = False)
+        Me.refuse = refuse
+        listener.Start()
+        Dim serving As New Threading.Thread(AddressOf Serve) With {.IsBackground = True}
+        serving.Start()
+    End Sub
+
+    Public ReadOnly Property Port() As Integer
+        Get
+            Return CType(listener.LocalEndpoint, Net.IPEndPoint).Port
+        End Get
+    End Property
+
+    Private Sub Serve()
+        Try
+            While True
+                Using client As Net.Sockets.TcpClient = listener.AcceptTcpClient()
+                    Dim reader As New StreamReader(client.GetStream())
+                    Dim writer As New StreamWriter(client.GetStream()) With {.NewLine = vbCrLf, .AutoFlush = True}
+                    writer.WriteLine("220 localhost ready")
+                    Dim line As String = reader.ReadLine()
+                    While line IsNot Nothing
+                        Select Case line.Split(" "c)(0).ToUpperInvariant()
+                            Case "RCPT" : writer.WriteLine(If(refuse, "550 5.1.1 No such user here", "250 2.1.5 Recipient ok"))
+                            Case "DATA"
+                                writer.WriteLine("354 Go ahead")
+                                Dim message As New Text.StringBuilder
+                                line = reader.ReadLine()
+                                While line <> "."
+                                    message.AppendLine(line)
+                                    line = reader.ReadLine()
+                                End While
+                                SyncLock Messages
+                                    Messages.Add(message.ToString())
+                                End SyncLock
+                                writer.WriteLine("250 2.0.0 Queued")
+                            Case "QUIT"
+                                writer.WriteLine("221 Bye")
+                                Exit While
+                            Case Else : writer.WriteLine("250 OK")
+                        End Select
+                        line = reader.ReadLine()
+                    End While
+                End Using
+            End While
+        Catch ex As Exception
+            ' The listener was stopped.
+        End Try
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        listener.Stop()
     End Sub
 End Class

@@ -114,7 +114,7 @@ Public Class Smtp
             If Username <> "" Then client.Authenticate(Username, Password)
             Try
                 client.Send(message.ToMimeMessage())
-            Catch ex As SmtpCommandException When result.Recipients.Count > 0 AndAlso ex.ErrorCode = SmtpErrorCode.RecipientNotAccepted
+            Catch ex As SmtpCommandException When result.Recipients.Count > 0 AndAlso result.Recipients.TrueForAll(Function(r) r.ServerResponse.Code <> 250)
             End Try
             client.Disconnect(True)
         End Using
