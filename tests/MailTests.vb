@@ -7,8 +7,7 @@ Imports System.Reflection
 Public Class MailTests
     Inherits TestBase
 
-    ' Where the service writes it: its domain's base directory and the name.
-    Private Shared ReadOnly ServiceLog As String = AppDomain.CurrentDomain.BaseDirectory & "ServiceLog.txt"
+    Private Shared ReadOnly ServiceLog As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ServiceLog.txt")
 
     Public Sub New()
         IO.File.Delete(ServiceLog)

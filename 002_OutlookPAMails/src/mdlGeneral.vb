@@ -58,7 +58,7 @@ Module mdlGeneral
     ''' closed for every line.
     ''' </summary>
     Private Sub AddServiceLog(ByVal logText As String)
-        Dim w As New StreamWriter(AppDomain.CurrentDomain.BaseDirectory & "ServiceLog.txt", True)
+        Dim w As New StreamWriter(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ServiceLog.txt"), True)
         w.WriteLine(Date.Now & " : " & logText)
         w.Close()
     End Sub
