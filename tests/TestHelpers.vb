@@ -85,8 +85,16 @@ Public MustInherit Class TestBase
         Application_DoEvents()
     End Sub
 
+    ''' <summary>
+    ''' Raises a control's event as a click on it does, through its On... method.
+    ''' </summary>
+    Protected Shared Sub Raise(ByVal control As Control, ByVal method As String, ByVal args As EventArgs)
+        control.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {args.GetType()}, Nothing).Invoke(control, {args})
+        Application_DoEvents()
+    End Sub
+
     Protected Shared Sub ClickLink(ByVal link As LinkLabel)
-        link.GetType().GetMethod("OnLinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(link, {New LinkLabelLinkClickedEventArgs(link.Links(0))})
+        Raise(link, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(link.Links(0)))
     End Sub
 
     Protected Shared Function Button(ByVal bars As Microsoft.Office.Core.CommandBars, ByVal bar As String, ByVal tag As String) As Microsoft.Office.Core.CommandBarButton
