@@ -21,6 +21,9 @@ Public MustInherit Class TestBase
     End Sub
 
     Protected Sub New()
+        For Each window As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            window.Close()
+        Next
         Dim database As String = Path.Combine(Folder, "OutlookPA.mdb")
         File.Delete(database)
         Using connection As New SqliteConnection("Data Source=" & database)
