@@ -182,6 +182,11 @@ Public Class GlacialList
     Public Property SortType() As SortTypes
     Public Property SuperFlatHeaderColor() As Color
 
+    Protected Overrides Sub OnBackColorChanged(ByVal e As EventArgs)
+        MyBase.OnBackColorChanged(e)
+        Grid.BackgroundColor = BackColor
+    End Sub
+
     ''' <summary>
     ''' A click on a checkbox ticks or clears it; the change is raised once the click is over, so
     ''' that a handler may refill the list.
