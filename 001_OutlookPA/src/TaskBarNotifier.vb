@@ -1,6 +1,6 @@
 ''' <summary>
 ''' The notifier window: a borderless window drawn from its background bitmap, with a close bitmap at
-''' its place and the title and text drawn in their rectangles.
+''' its place and the rectangles that hold its title and text.
 ''' </summary>
 Public Class TaskBarNotifier
     Inherits Form
@@ -35,11 +35,5 @@ Public Class TaskBarNotifier
     Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
         MyBase.OnPaint(e)
         If closeBitmap IsNot Nothing Then e.Graphics.DrawImage(closeBitmap, closeBitmapLocation)
-        TextRenderer.DrawText(e.Graphics, Text, Font, TitleRectangle, ForeColor)
-    End Sub
-
-    Protected Overrides Sub OnMouseClick(ByVal e As MouseEventArgs)
-        MyBase.OnMouseClick(e)
-        If closeBitmap IsNot Nothing AndAlso New Rectangle(closeBitmapLocation, closeBitmap.Size).Contains(e.Location) Then Hide()
     End Sub
 End Class

@@ -86,12 +86,6 @@ Namespace Microsoft.Office.Core
             Me.bar = bar
         End Sub
 
-        Public ReadOnly Property Count() As Integer
-            Get
-                Return Buttons.Count
-            End Get
-        End Property
-
         Public Function Add(Optional ByVal Type As Object = Nothing, Optional ByVal Id As Object = Nothing, Optional ByVal Parameter As Object = Nothing, Optional ByVal Before As Object = Nothing, Optional ByVal Temporary As Object = Nothing) As CommandBarButton
             Dim button As New CommandBarButton(Me)
             Buttons.Add(button)
