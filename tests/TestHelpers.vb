@@ -145,7 +145,7 @@ Public Class Dialogs
     ''' <summary>
     ''' A message box's message, or a form's title.
     ''' </summary>
-    Public Shared Function TextOf(ByVal form As Form) As String
+    Private Shared Function TextOf(ByVal form As Form) As String
         Dim message As FieldInfo = form.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
         Return If(message Is Nothing, form.Text, CStr(message.GetValue(form)))
     End Function
