@@ -93,6 +93,25 @@ Public Class LicenceTests
     End Sub
 
     <Fact>
+    Public Sub TrialWhoseLastStartLiesAheadOfTheClockIsExpired()
+        StartTrial(1)
+        RegistryManager.WriteRegistryValue("LastExecutedOn", CStr(Date.Now.AddDays(5)))
+        Dim texts As New List(Of String)
+        Dim purchase As Action(Of Form) = Sub(f)
+                                              texts.Add(CType(f, frmPurchase).Label1.Text)
+                                              f.Close()
+                                          End Sub
+        Using dialogs As New Dialogs(purchase, purchase)
+            Dim app As Outlook.Application = StartOutlook()
+            Assert.True(_License.TrialExpired)
+            ToolbarButton(app, "OutlookPA.Options").Execute()
+            Assert.DoesNotContain(Application.OpenForms.Cast(Of Form), Function(form) TypeOf form Is frmOptions)
+        End Using
+        Assert.Equal(2, texts.Count)
+        Assert.All(texts, Sub(text) Assert.Contains("trial of Outlook Personal  Assistant has expired.", text))
+    End Sub
+
+    <Fact>
     Public Sub RefusedValidationWipesTheKeyAndOpensRegister()
         Using dialogs As New Dialogs()
             _License.ValidateLicenseFromServer(Nothing)

@@ -423,7 +423,6 @@ Public Class LicenseManager
             ' On later runs the trial length is counted from the stored install date, not from
             ' today.
             _TrialExpireDate = _InstallDate.AddDays(TRIAL_DAYS_LENGTH)
-            _LastExecutedOn = Date.Now
             _IsTrialVersion = True
 
             ' An empty stored key leaves the user on the trial path below.
@@ -457,6 +456,7 @@ Public Class LicenseManager
             End If
 
             ' Persisting here also stores the new LastExecutedOn.
+            _LastExecutedOn = Date.Now
             SetCurrentDataToRegistry()
         End If
     End Sub
