@@ -34,6 +34,17 @@ Public Class LicenceTests
                End Sub
     End Function
 
+    ''' <summary>
+    ''' Keeps the purchase dialog's text, clicks Activate when asked, and closes the dialog.
+    ''' </summary>
+    Private Shared Function Purchase(ByVal texts As List(Of String), ByVal activate As Boolean) As Action(Of Form)
+        Return Sub(f)
+                   texts.Add(CType(f, frmPurchase).Label1.Text)
+                   If activate Then CType(f, frmPurchase).btnActivate.PerformClick()
+                   f.Close()
+               End Sub
+    End Function
+
     <Fact>
     Public Sub AboutShowsTheTrialEndAndRegisterChecksItsInput()
         Dim app As Outlook.Application = StartOutlook()
@@ -74,17 +85,12 @@ Public Class LicenceTests
     Public Sub ExpiredTrialShowsThePurchaseDialogInsteadOfTheScreens()
         StartTrial(15)
         Dim texts As New List(Of String)
-        Dim purchase As Action(Of Form) = Sub(f)
-                                              texts.Add(CType(f, frmPurchase).Label1.Text)
-                                              CType(f, frmPurchase).btnActivate.PerformClick()
-                                              f.Close()
-                                          End Sub
         Dim app As Outlook.Application
-        Using dialogs As New Dialogs(purchase)
+        Using dialogs As New Dialogs(Purchase(texts, True))
             app = StartOutlook()
             Assert.Equal("Activate Outlook Personal Assistant", dialogs.Texts(1))
         End Using
-        Using dialogs As New Dialogs(purchase)
+        Using dialogs As New Dialogs(Purchase(texts, True))
             ToolbarButton(app, "OutlookPA.ManageReminders").Execute()
             Assert.DoesNotContain(Application.OpenForms.Cast(Of Form), Function(form) TypeOf form Is frmManageReminders)
         End Using
@@ -97,11 +103,7 @@ Public Class LicenceTests
         StartTrial(1)
         RegistryManager.WriteRegistryValue("LastExecutedOn", CStr(Date.Now.AddDays(5)))
         Dim texts As New List(Of String)
-        Dim purchase As Action(Of Form) = Sub(f)
-                                              texts.Add(CType(f, frmPurchase).Label1.Text)
-                                              f.Close()
-                                          End Sub
-        Using dialogs As New Dialogs(purchase, purchase)
+        Using dialogs As New Dialogs(Purchase(texts, False), Purchase(texts, False))
             Dim app As Outlook.Application = StartOutlook()
             Assert.True(_License.TrialExpired)
             ToolbarButton(app, "OutlookPA.Options").Execute()
