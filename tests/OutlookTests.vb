@@ -9,6 +9,7 @@ Public Class OutlookTests
     Private Const ADD_REMINDER As String = "OutlookPA.MessgaeWindow.Add/Edit Reminder"
     Private Const REMOVE_REMINDER As String = "OutlookPA.MessgaeWindow.Remove Reminder"
     Private Const VIEW_MESSAGE As String = "OutlookPA.ShowMessage.View Message"
+    Private Const ADD_COMMENTS As String = "OutlookPA.MessgaeWindow.Add/Edit Comments"
 
     <Fact>
     Public Sub ConnectAddsTheToolbarAndStartsTheTrial()
@@ -50,6 +51,18 @@ Public Class OutlookTests
 
         Assert.Equal("Add/Edit Reminder", Button(window.CommandBars, "Standard", ADD_REMINDER).Caption)
         Assert.Equal("Remove Reminder", Button(window.CommandBars, "Standard", REMOVE_REMINDER).Caption)
+
+        ' Back in the older of two mail windows, its button acts on its own mail.
+        Open(app, NewMail(app, "Lunch plans"))
+        Raise(Application.OpenForms.Cast(Of Form)().First(Function(form) form.Text = "Quarterly report - Message"), "OnActivated", EventArgs.Empty)
+        Dim subject As String = ""
+        Using New Dialogs(Sub(f)
+                              subject = CType(f, frmAddReminder).lblSubject.Text
+                              f.Close()
+                          End Sub)
+            Button(window.CommandBars, "Standard", ADD_REMINDER).Execute()
+        End Using
+        Assert.Equal("Quarterly report", subject)
         CloseWindow("Quarterly report - Message")
         Assert.Null(Button(window.CommandBars, "Standard", ADD_REMINDER))
         Assert.Null(Button(window.CommandBars, "Standard", REMOVE_REMINDER))
@@ -80,6 +93,17 @@ Public Class OutlookTests
         Dim app As Outlook.Application = StartOutlook()
         Dim mail As Outlook.MailItem = NewMail(app, "Quarterly report")
         Dim window As Outlook.Inspector = Open(app, mail)
+        Using dialogs As New Dialogs(Sub(f)
+                                         Dim form As frmAddReminder = f
+                                         form.txtTitle.Text = "Call the bank"
+                                         form.cmbTimeEnd.Text = ""
+                                         form.btnSave.PerformClick()
+                                         form.Close()
+                                     End Sub)
+            Button(window.CommandBars, "Standard", ADD_REMINDER).Execute()
+            Assert.Contains("Invalid End Time entered. Please select or enter valid time.", dialogs.Texts)
+        End Using
+        Assert.Equal(0, Rows("Select * From Reminders").Count)
         Using dialogs As New Dialogs(FillReminder("Call the bank", Date.Today, "9:00 AM"))
             Button(window.CommandBars, "Standard", ADD_REMINDER).Execute()
             Assert.Contains("Reminder Saved successfully.", dialogs.Texts)
@@ -115,6 +139,7 @@ Public Class OutlookTests
     <InlineData("9:30 AM")>
     <InlineData("12:30 PM")>
     <InlineData("2:30 PM")>
+    <InlineData("12:30 AM")>
     Public Sub ReopenedReminderShowsTheTimeItWasSavedFor(ByVal time As String)
         Dim app As Outlook.Application = StartOutlook()
         Dim window As Outlook.Inspector = Open(app, NewMail(app, "Quarterly report"))
@@ -152,6 +177,17 @@ Public Class OutlookTests
         Assert.Null(AppointmentItemFromEntryId(appointmentId))
         Assert.Null(mail.UserProperties.Find(USER_PROPERTY_REMINDER))
         Assert.Null(mail.UserProperties.Find(USER_PROPERTY_COMMENTS))
+
+        ' The appointment was deleted in Outlook: the reminder is still removed.
+        Using New Dialogs(FillReminder("Call the bank", Date.Today, "9:00 AM"))
+            Button(window.CommandBars, "Standard", ADD_REMINDER).Execute()
+        End Using
+        AppointmentItemFromEntryId(Rows("Select * From Reminders")(0)("EntryID")).Delete()
+        Using dialogs As New Dialogs(Dialogs.Press("Yes"))
+            Button(window.CommandBars, "Standard", REMOVE_REMINDER).Execute()
+            Assert.Contains("Reminder has been removed from this mail.", dialogs.Texts)
+        End Using
+        Assert.Equal(0, Rows("Select * From Reminders").Count)
     End Sub
 
     <Fact>
@@ -194,7 +230,7 @@ Public Class OutlookTests
     Public Sub CommentsAreAddedEditedAndRemovedWithTheMailProperty()
         Dim app As Outlook.Application = StartOutlook()
         Dim mail As Outlook.MailItem = NewMail(app, "Quarterly report")
-        Dim comments As Microsoft.Office.Core.CommandBarButton = Button(Open(app, mail).CommandBars, "Standard", "OutlookPA.MessgaeWindow.Add/Edit Comments")
+        Dim comments As Microsoft.Office.Core.CommandBarButton = Button(Open(app, mail).CommandBars, "Standard", ADD_COMMENTS)
         Using dialogs As New Dialogs(Sub(f)
                                          SaveComments("")(f)
                                          SaveComments("Ask about Q3")(f)
@@ -221,5 +257,38 @@ Public Class OutlookTests
         Assert.Contains("Updated On: ", shown)
         Assert.Equal(0, Rows("Select * From Comments").Count)
         Assert.Null(mail.UserProperties.Find(USER_PROPERTY_COMMENTS))
+    End Sub
+
+    <Fact>
+    Public Sub DatesAreStoredAndFilteredMonthFirstUnderADayFirstCulture()
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+        Try
+            Dim app As Outlook.Application = StartOutlook()
+            Dim window As Outlook.Inspector = Open(app, NewMail(app, "Quarterly report"))
+            ' The last day of Manage Reminders' default view.
+            Dim lastDay As Date = Date.Today.AddDays(5)
+            Using New Dialogs(Sub(f)
+                                  FillReminder("Call the bank", lastDay, "9:00 AM")(f)
+                                  f.Close()
+                              End Sub)
+                Button(window.CommandBars, "Standard", ADD_REMINDER).Execute()
+            End Using
+            Assert.Equal(lastDay.AddHours(9), CDate(Rows("Select * From Reminders")(0)("ReminderStartTime")))
+            Using New Dialogs(Sub(f)
+                                  SaveComments("Ask about Q3")(f)
+                                  f.Close()
+                              End Sub)
+                Button(window.CommandBars, "Standard", ADD_COMMENTS).Execute()
+            End Using
+            Assert.Equal(Date.Today, CDate(Rows("Select * From Comments")(0)("SavedOn")).Date)
+
+            Dim form As New frmManageReminders
+            form.Show()
+            Assert.Equal(1, form.lvMain.Items.Count)
+            form.Close()
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
     End Sub
 End Class

@@ -79,6 +79,8 @@ Module DataHandler
 
             AddToLog(LOG_TYPE.ERROR_CRITICAL, "Failed to execute query: " & sql & vbCrLf & "Error message is: " & ex.Message, Nothing)
             Return Nothing
+        Finally
+            mConnection.Close()
         End Try
 
     End Function
@@ -108,6 +110,8 @@ Module DataHandler
             AddToLog(LOG_TYPE.ERROR_CRITICAL, "Failed to execute non query: " & sql & vbCrLf & "Error message is: " & ex.Message, Nothing)
 
             Return -1
+        Finally
+            mConnection.Close()
         End Try
     End Function
 

@@ -154,11 +154,16 @@ Public Class ExplEvents
 
 #Region "colInspectors Events"
     ''' <summary>
-    ''' Each new window replaces the tracked inspector. Activate and Close are then handled only for
-    ''' the most recently opened window.
+    ''' Each new window replaces the tracked inspector, and activating an older window tracks that
+    ''' one again, so the buttons act on the item of the window they are clicked in.
     ''' </summary>
     Private Sub m_colInspectors_NewInspector1(ByVal Inspector As Microsoft.Office.Interop.Outlook.Inspector) Handles m_colInspectors.NewInspector
         Me.m_objInspector = Inspector
+        AddHandler Inspector.Activate, Sub()
+                                           If Me.m_objInspector Is Inspector Then Exit Sub
+                                           Me.m_objInspector = Inspector
+                                           m_objInspector_Activate()
+                                       End Sub
     End Sub
 
 #End Region

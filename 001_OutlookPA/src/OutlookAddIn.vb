@@ -115,6 +115,7 @@ Public Class OutlookAddIn
     Private Sub btnAbout_Click(ByVal Ctrl As Microsoft.Office.Core.CommandBarButton, ByRef CancelDefault As Boolean) Handles btnAbout.Click
         Dim f As New frmfAbout
         f.ShowDialog()
+        f.Dispose()
         f = Nothing
 
     End Sub

@@ -13,11 +13,13 @@ Public Class frmManageReminders
         Dim sQL As String
         ' The constant condition lets every optional filter start with AND.
         sQL = "Select * From Reminders Where 1=1 "
+        ' Jet reads #...# date literals as month/day/year, so they are written in the invariant
+        ' culture. The To date counts up to the next midnight, so its whole day is included.
         If dtFrom.Checked Then
-            sQL = sQL & " AND ReminderStartTime >=#" & dtFrom.Value.ToShortDateString & "# "
+            sQL = sQL & " AND ReminderStartTime >=#" & dtFrom.Value.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "# "
         End If
         If dtTo.Checked Then
-            sQL = sQL & " AND ReminderEndTime <=#" & dtTo.Value.ToShortDateString & "# "
+            sQL = sQL & " AND ReminderEndTime <#" & dtTo.Value.AddDays(1).ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) & "# "
         End If
 
         If txtRemSubject.Text.Trim <> "" Then
@@ -176,8 +178,10 @@ Public Class frmManageReminders
     End Sub
 
     Private Sub btnRefresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnRefresh.Click
-        ' Clearing the direction makes the next refresh sort ascending by start time.
+        ' Clearing the direction makes the next refresh sort ascending by start time, and the
+        ' next header click starts ascending as well.
         LastSortOrder = ""
+        _lastColSorted = -1
         RefreshList()
     End Sub
 
@@ -201,6 +205,7 @@ Public Class frmManageReminders
                 mappItem = Nothing
                 mApp = Nothing
             Catch ex As Exception
+                MsgBox("There was a problem in accessing mail item associated with this reminder. The item might have been deleted.", MsgBoxStyle.Critical)
             End Try
         End If
     End Sub

@@ -57,12 +57,12 @@ Public Class frmSMTPSettings
         rst = DataHandler.ExecuteQuery("Select * From SMTPSettings", "")
         If rst.Rows.Count = 0 Then
             ' Each text value has its single quotes doubled so it stays inside its SQL literal,
-            ' e.g. O'Neil becomes O''Neil. The port goes in unquoted, and bActive is set to 1 only
-            ' here on the first insert.
+            ' e.g. O'Neil becomes O''Neil. The port is quoted as in the update, and bActive is set
+            ' to 1 only here on the first insert.
             sSQL = "INSERT INTO SMTPSettings(SMTPServer, SMTPUser, SMTPPassword, SMTPPort, bActive, EmailFromName, EmailFromAddress) values(" & "'" & txtServer.Text.Replace("'", "''") & "', '" & _
                 txtUser.Text.Replace("'", "''") & "', '" & _
                 txtPwd.Text.Replace("'", "''") & "', " & _
-                txtPort.Text & ", " & _
+                "'" & txtPort.Text.Replace("'", "''") & "', " & _
                 "1, '" & _
                 txtFromName.Text.Replace("'", "''") & "', '" & _
                 txtFromEmail.Text.Replace("'", "''") & "')"

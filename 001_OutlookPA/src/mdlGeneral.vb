@@ -101,12 +101,12 @@ Module mdlGeneral
 
     Public Function TimeStringFromDate(ByVal dt As Date) As String
         Dim sTime As String
-        ' Hours above 12 lose 12, hours before noon are AM, and the minutes are not padded: 14:05
-        ' gives "2:5 PM", 9:30 gives "9:30 AM".
+        ' Hours above 12 lose 12, midnight is hour 12, hours before noon are AM, and the minutes
+        ' are not padded: 14:05 gives "2:5 PM", 9:30 gives "9:30 AM", 0:30 gives "12:30 AM".
         If (dt.Hour > 12) Then
             sTime = dt.Hour - 12 & ":" & dt.Minute & " PM"
         Else
-            sTime = dt.Hour & ":" & dt.Minute & IIf(dt.Hour = 12, " PM", " AM")
+            sTime = IIf(dt.Hour = 0, 12, dt.Hour) & ":" & dt.Minute & IIf(dt.Hour = 12, " PM", " AM")
         End If
 
         Return sTime
@@ -208,9 +208,7 @@ Module mdlGeneral
         If EntryId = "" Then
             oAppt = DataHandler.oApplication.CreateItem(Outlook.OlItemType.olAppointmentItem)
         Else
-            Dim oNS As Outlook.NameSpace = DataHandler.oApplication.GetNamespace("MAPI")
-            oAppt = oNS.GetItemFromID(EntryId)
-            oNS = Nothing
+            oAppt = AppointmentItemFromEntryId(EntryId)
 
             ' The stored ID no longer resolves, so the reminder is recreated rather than failing.
             If oAppt Is Nothing Then

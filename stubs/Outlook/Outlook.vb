@@ -1,8 +1,8 @@
 ' Stand-in for Outlook itself (Microsoft.Office.Interop.Outlook), the host program that loads the
 ' add-in. Only the members the add-in calls: items live in a small in-memory store and get an
-' EntryID when saved; the explorer window lists them, and opening one shows its item window
-' (inspector), raising NewInspector, then Activate when it shows and whenever it is activated, and
-' Close when it closes.
+' EntryID when saved; the explorer window lists them (the Delete key deletes one), and opening one
+' shows its item window (inspector), raising NewInspector, then Activate when it shows and whenever
+' it is activated, and Close when it closes.
 Imports Microsoft.Office.Core
 
 Namespace Microsoft.Office.Interop.Outlook
@@ -59,11 +59,11 @@ Namespace Microsoft.Office.Interop.Outlook
         End Sub
 
         ''' <summary>
-        ''' Nothing for an id that is not in the store.
+        ''' Fails for an id that is not in the store, as for a deleted item.
         ''' </summary>
         Public Function GetItemFromID(ByVal EntryIDItem As String, Optional ByVal EntryIDStore As Object = Nothing) As Object
             Dim item As OutlookItem = Nothing
-            app.Store.TryGetValue(EntryIDItem, item)
+            If Not app.Store.TryGetValue(EntryIDItem, item) Then Throw New System.Runtime.InteropServices.COMException("No item with this EntryID is in the store.")
             Return item
         End Function
     End Class
@@ -183,6 +183,7 @@ Namespace Microsoft.Office.Interop.Outlook
             CommandBars = New CommandBars(Window)
             AddHandler app.StoreChanged, AddressOf ShowItems
             AddHandler list.DoubleClick, Sub() If list.SelectedItems.Count > 0 Then CType(list.SelectedItems(0).Tag, OutlookItem).Display()
+            AddHandler list.KeyDown, Sub(sender, e) If e.KeyCode = Keys.Delete AndAlso list.SelectedItems.Count > 0 Then CType(list.SelectedItems(0).Tag, OutlookItem).Delete()
         End Sub
 
         Public ReadOnly Property CommandBars() As CommandBars
