@@ -97,6 +97,22 @@ Public Class MailTests
     End Sub
 
     <Fact>
+    Public Sub AFailingDatabaseIsLoggedAndTheServiceRunsOn()
+        IO.File.Delete(IO.Path.Combine(Folder, "OutlookPA.mdb"))
+        Dim service As New OutlookPAMails.OutlookPAMails
+        GetType(OutlookPAMails.OutlookPAMails).GetField("mTimer", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(service, New Threading.Timer(Sub(state) Return, Nothing, Threading.Timeout.Infinite, Threading.Timeout.Infinite))
+        Using dialogs As New Dialogs()
+            service.TimerCallBack(Nothing)
+            Assert.Equal(-1, OutlookPAMails.ExecuteNonQuery("Delete From Reminders"))
+            Assert.Empty(dialogs.Texts)
+        End Using
+        Dim log As String = IO.File.ReadAllText(ServiceLog)
+        Assert.Contains("Error in Executing Query: ", log)
+        Assert.Contains("Failed to send reminder mails. ", log)
+        Assert.Contains("Error in Executing Non Query: ", log)
+    End Sub
+
+    <Fact>
     Public Sub InstallerRegistersAnAutomaticLocalSystemService()
         Dim installer As New OutlookPAMails.ProjectInstaller
         Assert.Equal("OutlookPAMails", installer.ServiceInstaller1.ServiceName)

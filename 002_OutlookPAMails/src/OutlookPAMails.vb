@@ -76,9 +76,13 @@ Public Class OutlookPAMails
     Sub TimerCallBack(ByVal data As Object)
         ' A new PAMails on each tick, so servers and receivers are read fresh on every run.
         Dim myPAMails As New PAMails
-        myPAMails.SendReminderMails()
-        ' Re-armed only after the run finishes, so runs never overlap. The 20 seconds count from
-        ' the end of one run.
+        Try
+            myPAMails.SendReminderMails()
+        Catch ex As Exception
+            AddServiceLog(LOG_TYPE.ERROR_CRITICAL, "Failed to send reminder mails. " & ex.Message)
+        End Try
+        ' Re-armed only after the run finishes, failed or not, so runs never overlap. The 20
+        ' seconds count from the end of one run.
         mTimer.Change(New TimeSpan(0, 0, TIMER_TICK_TIME_SECONDS), TimeSpan.Zero)
     End Sub
 End Class

@@ -41,8 +41,9 @@ Module mdlData
     End Property
 
     ''' <summary>
-    ''' An empty conString uses the Jet connection to DBPath. On any failure this returns Nothing,
-    ''' not an empty table, so a caller that reads Rows gets a NullReferenceException.
+    ''' An empty conString uses the Jet connection to DBPath. On any failure this logs the error to
+    ''' the service log and returns Nothing, not an empty table, so a caller that reads Rows gets a
+    ''' NullReferenceException.
     ''' </summary>
     Public Function ExecuteQuery(ByVal sql As String, Optional ByVal conString As String = "") As DataTable
         Dim con As OleDbConnection
@@ -62,13 +63,15 @@ Module mdlData
             con.Close()
             Return table
         Catch ex As Exception
-            MsgBox("Error in Executing Query: " & ex.Message & vbCrLf & "Query: " & sql)
+            AddServiceLog(LOG_TYPE.ERROR_CRITICAL, "Error in Executing Query: " & ex.Message & vbCrLf & "Query: " & sql)
             Return Nothing
+        Finally
+            con.Close()
         End Try
     End Function
 
     ''' <summary>
-    ''' Returns the number of affected rows, or -1 on failure.
+    ''' Returns the number of affected rows, or -1 on failure, which is logged to the service log.
     ''' </summary>
     Public Function ExecuteNonQuery(ByVal sql As String, Optional ByVal conString As String = "") As Integer
         Dim con As OleDbConnection
@@ -85,8 +88,10 @@ Module mdlData
             con.Close()
             Return result
         Catch ex As Exception
-            MsgBox("Error in Executing Non Query: " & ex.Message & vbCrLf & "Query: " & sql)
+            AddServiceLog(LOG_TYPE.ERROR_CRITICAL, "Error in Executing Non Query: " & ex.Message & vbCrLf & "Query: " & sql)
             Return -1
+        Finally
+            con.Close()
         End Try
     End Function
 

@@ -18,7 +18,7 @@ Module mdlGeneral
                 Dim sql As String = "Select bEnableServiceLog From Options"
                 Dim t As DataTable = ExecuteQuery(sql)
 
-                If t.Rows.Count = 0 Then
+                If t Is Nothing OrElse t.Rows.Count = 0 Then
                     Return _bEnableServiceLog
                 Else
                     _bEnableServiceLog = CBool(t.Rows(0)("bEnableServiceLog"))
