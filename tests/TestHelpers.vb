@@ -28,7 +28,7 @@ Public MustInherit Class TestBase
         File.Delete(database)
         Using connection As New SqliteConnection("Data Source=" & database)
             connection.Open()
-            Using command As New SqliteCommand(File.ReadAllText(Path.Combine(RepoRoot, "001_OutlookPA", "src", "OutlookPA.sql")), connection)
+            Using command As New SqliteCommand(File.ReadAllText(Path.Combine(RepoRoot, "OutlookPA", "OutlookPA.sql")), connection)
                 command.ExecuteNonQuery()
             End Using
         End Using
