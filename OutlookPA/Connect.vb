@@ -83,7 +83,7 @@ Public Class Connect : Implements Extensibility.IDTExtensibility2
             ' are added. Both counts are evaluated because And does not short-circuit.
             If oApplication.Explorers.Count = 0 And oApplication.Inspectors.Count = 0 Then Exit Sub
             ' Exposes this instance through the COMAddIn's Object property.
-            oApplication.COMAddIns.Item(ProgId.ToString).Object = Me
+            oApplication.COMAddIns.Item(ProgId).Object = Me
             Call MakeAddinVisible()
 
             AddToLog(LOG_TYPE.INFORMATION, "Initiating Outlook addin class to add buttons", Nothing)

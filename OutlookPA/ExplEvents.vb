@@ -53,8 +53,6 @@ Public Class ExplEvents
     ''' first and added only when missing, so repeated activations don't stack duplicates.
     ''' </summary>
     Private Sub m_objInspector_Activate() Handles m_objInspector.Activate
-        Dim oControl As Object
-        Dim oControls As Office.CommandBarControls
         If Me.m_objInspector.CurrentItem Is Nothing Then
             Exit Sub
         Else
@@ -70,22 +68,22 @@ Public Class ExplEvents
 
                 ' The tag strings here must stay identical to the ones passed to SetButtonProps,
                 ' or the lookup misses and a second button is added.
-                oBtnReminder = m_objInspector.CommandBars.Item("Standard").FindControl(1, , "OutlookPA.MessgaeWindow.Add/Edit Reminder")
-                oBtnRemoveReminder = m_objInspector.CommandBars.Item("Standard").FindControl(1, , "OutlookPA.MessgaeWindow.Remove Reminder")
-                oBtnComments = m_objInspector.CommandBars.Item("Standard").FindControl(1, , "OutlookPA.MessgaeWindow.Add/Edit Comments")
+                oBtnReminder = m_objInspector.CommandBars.Item("Standard").FindControl(Office.MsoControlType.msoControlButton, , "OutlookPA.MessgaeWindow.Add/Edit Reminder")
+                oBtnRemoveReminder = m_objInspector.CommandBars.Item("Standard").FindControl(Office.MsoControlType.msoControlButton, , "OutlookPA.MessgaeWindow.Remove Reminder")
+                oBtnComments = m_objInspector.CommandBars.Item("Standard").FindControl(Office.MsoControlType.msoControlButton, , "OutlookPA.MessgaeWindow.Add/Edit Comments")
 
                 If oBtnReminder Is Nothing Then
-                    ' Type 1 is a plain button. The final True adds it as temporary, so it is not
-                    ' kept in the toolbar once Outlook closes.
-                    oBtnReminder = m_objInspector.CommandBars.Item("Standard").Controls.Add(1, , , , True)
+                    ' The final True adds it as temporary, so it is not kept in the toolbar once
+                    ' Outlook closes.
+                    oBtnReminder = m_objInspector.CommandBars.Item("Standard").Controls.Add(Office.MsoControlType.msoControlButton, , , , True)
                 End If
 
                 If oBtnRemoveReminder Is Nothing Then
-                    oBtnRemoveReminder = m_objInspector.CommandBars.Item("Standard").Controls.Add(1, , , , True)
+                    oBtnRemoveReminder = m_objInspector.CommandBars.Item("Standard").Controls.Add(Office.MsoControlType.msoControlButton, , , , True)
                 End If
 
                 If oBtnComments Is Nothing Then
-                    oBtnComments = m_objInspector.CommandBars.Item("Standard").Controls.Add(1, , , , True)
+                    oBtnComments = m_objInspector.CommandBars.Item("Standard").Controls.Add(Office.MsoControlType.msoControlButton, , , , True)
                 End If
 
                 With oBtnRemoveReminder
@@ -108,10 +106,10 @@ Public Class ExplEvents
                         Exit Sub
                     End If
 
-                    oBtnShowMessage = m_objInspector.CommandBars.Item("Standard").FindControl(1, , "OutlookPA.ShowMessage.View Message")
+                    oBtnShowMessage = m_objInspector.CommandBars.Item("Standard").FindControl(Office.MsoControlType.msoControlButton, , "OutlookPA.ShowMessage.View Message")
 
                     If oBtnShowMessage Is Nothing Then
-                        oBtnShowMessage = m_objInspector.CommandBars.Item("Standard").Controls.Add(1, , , , True)
+                        oBtnShowMessage = m_objInspector.CommandBars.Item("Standard").Controls.Add(Office.MsoControlType.msoControlButton, , , , True)
                     End If
 
                     With oBtnShowMessage
@@ -157,7 +155,7 @@ Public Class ExplEvents
     ''' Each new window replaces the tracked inspector, and activating an older window tracks that
     ''' one again, so the buttons act on the item of the window they are clicked in.
     ''' </summary>
-    Private Sub m_colInspectors_NewInspector1(ByVal Inspector As Microsoft.Office.Interop.Outlook.Inspector) Handles m_colInspectors.NewInspector
+    Private Sub m_colInspectors_NewInspector(ByVal Inspector As Microsoft.Office.Interop.Outlook.Inspector) Handles m_colInspectors.NewInspector
         Me.m_objInspector = Inspector
         AddHandler Inspector.Activate, Sub()
                                            If Me.m_objInspector Is Inspector Then Exit Sub

@@ -48,7 +48,7 @@ Public Class OutlookAddIn
         Dim cmdBars As CommandBars, X As Integer
 
         Try
-            cmdBars = CType(oApplication.ActiveExplorer.CommandBars, CommandBars)
+            cmdBars = oApplication.ActiveExplorer.CommandBars
             Try
 
                 oStandardBar = Nothing

@@ -115,9 +115,6 @@ Module mdlGeneral
     Public Sub AddToLog(ByVal entryType As LOG_TYPE, ByVal logText As String, Optional ByVal ex As Exception = Nothing)
         If bEnableLog = False Then Exit Sub
 
-        Dim nLineNumber As Integer = -1
-        Dim sFileName As String = ""
-
         Dim sMethodName As String = ""
 
         Dim oStackTrace As New System.Diagnostics.StackTrace(True)
@@ -129,11 +126,7 @@ Module mdlGeneral
 
         sMethodName = objMethodBase.Name
 
-        nLineNumber = oStackFrame.GetFileLineNumber
-        sFileName = oStackFrame.GetFileName
-
         If sMethodName Is Nothing Then sMethodName = ""
-        If sFileName Is Nothing Then sFileName = ""
 
         AddToLog(logText & " [" & sMethodName & "]" & "[" & entryType.ToString & "]")
     End Sub
@@ -187,7 +180,6 @@ Module mdlGeneral
             picture = nsa.GetManifestResourceStream("OutlookPA.32c.bmp")
             mask = nsa.GetManifestResourceStream("OutlookPA.32b.bmp")
 
-            Dim axhost As New MyAxHost
             Dim ppicture As stdole.IPictureDisp
             Dim pmask As stdole.IPictureDisp
 
