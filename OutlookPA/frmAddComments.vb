@@ -82,8 +82,8 @@ Partial Public Class frmAddComments
             Dim up As Outlook.UserProperty
             ' Finding the property first lets repeated saves overwrite one property instead of
             ' adding a second.
-            up = Me.m_MailItem.UserProperties.Find("OutlookPA Comments")
-            If up Is Nothing Then up = Me.m_MailItem.UserProperties.Add("OutlookPA Comments", Outlook.OlUserPropertyType.olText)
+            up = Me.m_MailItem.UserProperties.Find(USER_PROPERTY_COMMENTS)
+            If up Is Nothing Then up = Me.m_MailItem.UserProperties.Add(USER_PROPERTY_COMMENTS, Outlook.OlUserPropertyType.olText)
             up.Value = Me.txtComments.Text
             Me.m_MailItem.Save()
             Me.Close()

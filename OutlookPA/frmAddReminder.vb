@@ -33,7 +33,7 @@ Public Class frmAddReminder
     ''' </summary>
     Public m_MailItem As Outlook.MailItem
 
-    Private Function VAlidateForm() As Boolean
+    Private Function ValidateForm() As Boolean
         If txtTitle.Text.Trim = "" Then
             MsgBox("Enter subject of reminder.", MsgBoxStyle.Critical)
             Return False
@@ -150,7 +150,7 @@ Public Class frmAddReminder
     End Sub
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
-        If VAlidateForm() = False Then Exit Sub
+        If ValidateForm() = False Then Exit Sub
         ' Only the date part of the picker is used; the time comes from the combo text, e.g. short
         ' date & " 9:30 AM".
         Dim dtStart As Date = CDate(dtDate.Value.ToShortDateString & " " & cmbTime.Text)
@@ -187,9 +187,9 @@ Public Class frmAddReminder
         ' The message notes are written and the dialog closed only when a row was affected.
         If DataHandler.ExecuteNonQuery(sSQL, "") > 0 Then
             MsgBox("Reminder Saved successfully.", MsgBoxStyle.Information)
-            AddUserProperties("OutlookPA Reminder", txtTitle.Text & " On " & dtDate.Value.ToShortDateString _
+            AddUserProperties(USER_PROPERTY_REMINDER, txtTitle.Text & " On " & dtDate.Value.ToShortDateString _
                     & " " & cmbTime.Text & ", " & IIf(chkActive.Checked = True, "Active", "Not Active"))
-            AddUserProperties("OutlookPA Comments", txtDetails.Text)
+            AddUserProperties(USER_PROPERTY_COMMENTS, txtDetails.Text)
             Me.Close()
         End If
     End Sub

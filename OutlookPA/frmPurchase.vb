@@ -8,15 +8,15 @@ Public Class frmPurchase
 
 #End Region
     ''' <summary>
-    ''' Replaces the designer text, which only covers the expired case. The 14-day length is fixed
-    ''' here and not read from the licence.
+    ''' Replaces the designer text, which only covers the expired case. The trial length is
+    ''' TRIAL_DAYS_LENGTH, not read from the licence.
     ''' </summary>
     Private Sub frmPurchase_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         If _License.TrialExpired Then
-            Label1.Text = "Your " & 14 & " days trial of Outlook Personal  Assistant has expired. Please either choose to purchase the Outlook Personal Assistant or remove from your computer."
+            Label1.Text = "Your " & TRIAL_DAYS_LENGTH & " days trial of Outlook Personal  Assistant has expired. Please either choose to purchase the Outlook Personal Assistant or remove from your computer."
         Else
             ' The expiry date uses the current culture's short date format.
-            Label1.Text = "Your " & 14 & " days trial of Outlook Personal  Assistant will expire on " & _License.TrialExpireDate.ToShortDateString & ". Meanwhile, you can decide to purchase Outlook Personal Assistant at any time or you can record your experience to Outlook Personal Assistant team by clicking link below to help make it better."
+            Label1.Text = "Your " & TRIAL_DAYS_LENGTH & " days trial of Outlook Personal  Assistant will expire on " & _License.TrialExpireDate.ToShortDateString & ". Meanwhile, you can decide to purchase Outlook Personal Assistant at any time or you can record your experience to Outlook Personal Assistant team by clicking link below to help make it better."
         End If
     End Sub
 
