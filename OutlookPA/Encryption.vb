@@ -76,7 +76,7 @@ Public Class Encryption
         Dim ascii As New ASCIIEncoding
         Dim plainText() As Byte
         Dim ms As MemoryStream
-        Dim t As String, i As String, tt As String
+        Dim decoded As String, character As String, result As String
         transform = aes.CreateDecryptor(KEY, IV)
         ms = New MemoryStream(Convert.FromBase64String(text))
         cs = New CryptoStream(ms, transform, CryptoStreamMode.Read)
@@ -85,15 +85,15 @@ Public Class Encryption
         ' 25-byte buffer.
         ReDim plainText(text.Length)
         cs.Read(plainText, 0, plainText.Length)
-        t = ascii.GetString(plainText)
-        tt = ""
-        For index As Integer = 0 To t.Length - 1
-            i = Mid(t, index + 1, 1)
+        decoded = ascii.GetString(plainText)
+        result = ""
+        For index As Integer = 0 To decoded.Length - 1
+            character = Mid(decoded, index + 1, 1)
             ' The first NUL ends the text, which trims the zero tail. Plaintext containing a NUL
             ' is cut at that point.
-            If i = vbNullChar Then Return tt
-            tt &= i
+            If character = vbNullChar Then Return result
+            result &= character
         Next
-        Return tt
+        Return result
     End Function
 End Class

@@ -6,8 +6,8 @@ Public Class frmManageReminders
     ''' <summary>
     ''' -1 matches no column, so the first header click always starts ascending.
     ''' </summary>
-    Private _lastColSorted As Object = -1
-    Private _LAstOrderByCol As String = ""
+    Private _lastColSorted As Integer = -1
+    Private _LastOrderByCol As String = ""
 
     Private Sub RefreshList(Optional ByVal OrderBy As String = "ReminderStartTime", Optional ByVal preserveLastOrder As Boolean = False)
         Dim sQL As String
@@ -41,7 +41,7 @@ Public Class frmManageReminders
             ' and ASC gives DESC. Clicking the same header twice therefore reverses the order.
             If LastSortOrder = "" Then LastSortOrder = " ASC" Else If LastSortOrder = " ASC" Then LastSortOrder = " DESC" Else If LastSortOrder = " DESC" Then LastSortOrder = " ASC"
         End If
-        _LAstOrderByCol = OrderBy
+        _LastOrderByCol = OrderBy
         sQL = sQL & " Order By " & OrderBy & LastSortOrder
         dt = DataHandler.ExecuteQuery(sQL, "")
 
@@ -100,7 +100,7 @@ Public Class frmManageReminders
             frm.Dispose()
             ' Keeps the current column and direction so editing a reminder does not flip the
             ' order.
-            RefreshList(_LAstOrderByCol, True)
+            RefreshList(_LastOrderByCol, True)
             Try
                 ' Reselects by position, not by item. After the requery that row may hold another
                 ' reminder or no longer exist, and the error is ignored.
@@ -198,12 +198,12 @@ Public Class frmManageReminders
                 Dim it As System.Windows.Forms.ListViewItem
                 it = lvMain.SelectedItems(0)
 
-                Dim mappItem As Outlook.MailItem
-                Dim mApp As Outlook.NameSpace = DataHandler.oApplication.GetNamespace("MAPI")
-                mappItem = mApp.GetItemFromID(it.Tag)
-                mappItem.Display()
-                mappItem = Nothing
-                mApp = Nothing
+                Dim mailItem As Outlook.MailItem
+                Dim oNS As Outlook.NameSpace = DataHandler.oApplication.GetNamespace("MAPI")
+                mailItem = oNS.GetItemFromID(it.Tag)
+                mailItem.Display()
+                mailItem = Nothing
+                oNS = Nothing
             Catch ex As Exception
                 MsgBox("There was a problem in accessing mail item associated with this reminder. The item might have been deleted.", MsgBoxStyle.Critical)
             End Try

@@ -7,17 +7,17 @@ Public Class frmOptions
     Private Sub LoadOptions()
         Dim sSQL As String
         sSQL = "Select * From Options"
-        Dim dtFrom As DataTable = DataHandler.ExecuteQuery(sSQL, "")
-        If dtFrom.Rows.Count = 0 Then
+        Dim dtOptions As DataTable = DataHandler.ExecuteQuery(sSQL, "")
+        If dtOptions.Rows.Count = 0 Then
             chkEnableMails.Checked = True
             chkEnableMailsLog.Checked = False
             chkEnableAddinLog.Checked = False
         Else
             ' Each column value is converted to Boolean implicitly, so a DBNull value in any of
             ' them throws here.
-            chkEnableAddinLog.Checked = dtFrom.Rows(0).Item("bEnableAddInLog")
-            chkEnableMails.Checked = dtFrom.Rows(0).Item("bEnableReminderMails")
-            chkEnableMailsLog.Checked = dtFrom.Rows(0).Item("bEnableServiceLog")
+            chkEnableAddinLog.Checked = dtOptions.Rows(0).Item("bEnableAddInLog")
+            chkEnableMails.Checked = dtOptions.Rows(0).Item("bEnableReminderMails")
+            chkEnableMailsLog.Checked = dtOptions.Rows(0).Item("bEnableServiceLog")
         End If
     End Sub
 
@@ -30,15 +30,15 @@ Public Class frmOptions
     End Sub
 
     Private Sub lblMailRecepients_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblMailRecepients.LinkClicked
-        Dim objMailRecepientsFrom As New frmMailRecepients
-        Call objMailRecepientsFrom.ShowDialog()
-        objMailRecepientsFrom = Nothing
+        Dim objMailRecepientsForm As New frmMailRecepients
+        Call objMailRecepientsForm.ShowDialog()
+        objMailRecepientsForm = Nothing
     End Sub
 
     Private Sub lblMailSetting_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lblMailSetting.LinkClicked
-        Dim SMTPSettingFrom As New frmSMTPSettings
-        Call SMTPSettingFrom.ShowDialog()
-        SMTPSettingFrom = Nothing
+        Dim SMTPSettingForm As New frmSMTPSettings
+        Call SMTPSettingForm.ShowDialog()
+        SMTPSettingForm = Nothing
     End Sub
 
     ''' <summary>
@@ -48,8 +48,8 @@ Public Class frmOptions
 
         Dim sSQL As String
         sSQL = "Select * From Options"
-        Dim dtFrom As DataTable = DataHandler.ExecuteQuery(sSQL, "")
-        If dtFrom.Rows.Count = 0 Then
+        Dim dtOptions As DataTable = DataHandler.ExecuteQuery(sSQL, "")
+        If dtOptions.Rows.Count = 0 Then
             sSQL = "INSERT INTO Options(bEnableReminderMails, bEnableServiceLog, bEnableAddInLog) Values("
             sSQL = sSQL & IIf(chkEnableMails.Checked, 1, "0") & ", " & IIf(chkEnableMailsLog.Checked, 1, "0") & ", " & IIf(chkEnableAddinLog.Checked, 1, "0") & ")"
 
