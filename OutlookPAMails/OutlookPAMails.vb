@@ -62,7 +62,7 @@ Public Class OutlookPAMails
         Try
             ' One-shot timer: the first run starts 20 seconds after start-up, and the
             ' TimeSpan.Zero period means it does not repeat on its own.
-            mTimer = New Timer(AddressOf Me.TimerCallBack, Nothing, New TimeSpan(0, 0, TIMER_TICK_TIME_SECONDS), TimeSpan.Zero)
+            mTimer = New Timer(AddressOf Me.TimerCallBack, Nothing, New TimeSpan(0, TIMER_TICK_TIME_MINUTES, TIMER_TICK_TIME_SECONDS), TimeSpan.Zero)
             Call AddServiceLog(LOG_TYPE.INFORMATION, "Thread started, waiting for occuracne.")
         Catch ex As Exception
             AddServiceLog(LOG_TYPE.ERROR_CRASH, "Failed to start thread. " & ex.Message)
@@ -83,6 +83,6 @@ Public Class OutlookPAMails
         End Try
         ' Re-armed only after the run finishes, failed or not, so runs never overlap. The 20
         ' seconds count from the end of one run.
-        mTimer.Change(New TimeSpan(0, 0, TIMER_TICK_TIME_SECONDS), TimeSpan.Zero)
+        mTimer.Change(New TimeSpan(0, TIMER_TICK_TIME_MINUTES, TIMER_TICK_TIME_SECONDS), TimeSpan.Zero)
     End Sub
 End Class

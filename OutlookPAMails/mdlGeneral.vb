@@ -16,12 +16,12 @@ Module mdlGeneral
             If _LastLogSettingChecked = Date.MinValue Or _LastLogSettingChecked.AddMinutes(10) < Date.Now Then
                 _LastLogSettingChecked = Date.Now
                 Dim sql As String = "Select bEnableServiceLog From Options"
-                Dim t As DataTable = ExecuteQuery(sql)
+                Dim options As DataTable = ExecuteQuery(sql)
 
-                If t Is Nothing OrElse t.Rows.Count = 0 Then
+                If options Is Nothing OrElse options.Rows.Count = 0 Then
                     Return _bEnableServiceLog
                 Else
-                    _bEnableServiceLog = CBool(t.Rows(0)("bEnableServiceLog"))
+                    _bEnableServiceLog = CBool(options.Rows(0)("bEnableServiceLog"))
                     Return _bEnableServiceLog
                 End If
             End If
@@ -36,21 +36,16 @@ Module mdlGeneral
     Public Sub AddServiceLog(ByVal entryType As LOG_TYPE, ByVal logText As String)
         If EnableServiceLog = False Then Exit Sub
 
-        Dim lno As Integer = -1
-        Dim f As String = ""
-        Dim m As String = ""
+        Dim methodName As String = ""
 
-        Dim st As New System.Diagnostics.StackTrace(True)
-        Dim sf As System.Diagnostics.StackFrame = st.GetFrame(1)
-        Dim mi As System.Reflection.MethodInfo = sf.GetMethod
-        m = mi.Name
-        lno = sf.GetFileLineNumber
-        f = sf.GetFileName
+        Dim trace As New System.Diagnostics.StackTrace(True)
+        Dim frame As System.Diagnostics.StackFrame = trace.GetFrame(1)
+        Dim method As System.Reflection.MethodInfo = frame.GetMethod
+        methodName = method.Name
 
-        If m Is Nothing Then m = ""
-        If f Is Nothing Then f = ""
+        If methodName Is Nothing Then methodName = ""
 
-        AddServiceLog(logText & " [" & m & "][" & entryType.ToString & "]")
+        AddServiceLog(logText & " [" & methodName & "][" & entryType.ToString & "]")
     End Sub
 
     ''' <summary>
@@ -58,9 +53,9 @@ Module mdlGeneral
     ''' closed for every line.
     ''' </summary>
     Private Sub AddServiceLog(ByVal logText As String)
-        Dim w As New StreamWriter(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ServiceLog.txt"), True)
-        w.WriteLine(Date.Now & " : " & logText)
-        w.Close()
+        Dim writer As New StreamWriter(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ServiceLog.txt"), True)
+        writer.WriteLine(Date.Now & " : " & logText)
+        writer.Close()
     End Sub
 
 End Module
