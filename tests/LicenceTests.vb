@@ -1,8 +1,8 @@
 Imports Outlook = Microsoft.Office.Interop.Outlook
 
 ''' <summary>
-''' The trial and the licence (J1's trial, J6, J7, J8, J13), against the licence server stand-in that
-''' the tests' proxy setting points at.
+''' The trial and the licence (About, activation, the expired trial and re-validation), against the
+''' licence server stand-in that the tests' proxy setting points at.
 ''' </summary>
 Public Class LicenceTests
     Inherits TestBase

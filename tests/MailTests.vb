@@ -1,8 +1,8 @@
 Imports System.Reflection
 
 ''' <summary>
-''' Reminder mails: the service's pass (J15) with its Options switches, its installer (J16), and the
-''' SMTP settings screen (J5), against SMTP peers on this machine.
+''' Reminder mails: the service's pass with its Options switches, its installer, and the SMTP settings
+''' screen, against SMTP peers on this machine.
 ''' </summary>
 Public Class MailTests
     Inherits TestBase

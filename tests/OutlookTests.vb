@@ -1,7 +1,7 @@
 Imports Outlook = Microsoft.Office.Interop.Outlook
 
 ''' <summary>
-''' The add-in in Outlook: its start (J1) and its item-window buttons (J9 to J12, J14).
+''' The add-in in Outlook: its start and its item-window buttons.
 ''' </summary>
 Public Class OutlookTests
     Inherits TestBase
@@ -202,7 +202,7 @@ Public Class OutlookTests
         Dim window As Outlook.Inspector = Open(app, appointment)
 
         Button(window.CommandBars, "Standard", VIEW_MESSAGE).Execute()
-        Application_DoEvents()
+        DoEvents()
         Assert.Same(mail, app.ActiveInspector.CurrentItem)
 
         mail.Delete()

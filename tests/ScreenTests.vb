@@ -1,7 +1,7 @@
 Imports Outlook = Microsoft.Office.Interop.Outlook
 
 ''' <summary>
-''' The add-in's screens: Manage Reminders (J2), Options (J3) and Mail Recipients (J4).
+''' The add-in's screens: Manage Reminders, Options and Mail Recipients.
 ''' </summary>
 Public Class ScreenTests
     Inherits TestBase
@@ -119,7 +119,7 @@ Public Class ScreenTests
             form.chkPlainText.Checked = True
             form.btnSave.PerformClick()
             form.lstMain.Focus()
-            Application_DoEvents()
+            DoEvents()
             ClickLink(form.btnRemove)
             Assert.Equal({"Please write a valid email address for this receipient.", "There is already a receipient with this email address added and receiving non plain text format of reminder mail. Please either choose to receive reminders in plain text or write any other email address.", "Please select an item to remove."}, dialogs.Texts)
         End Using

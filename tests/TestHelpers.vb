@@ -73,10 +73,10 @@ Public MustInherit Class TestBase
     ''' </summary>
     Protected Shared Function Open(ByVal app As Outlook.Application, ByVal item As Outlook.OutlookItem) As Outlook.Inspector
         item.Display()
-        Application_DoEvents()
+        DoEvents()
         Return app.ActiveInspector()
     End Function
-    Protected Shared Sub Application_DoEvents()
+    Protected Shared Sub DoEvents()
         For i As Integer = 1 To 5
             System.Windows.Forms.Application.DoEvents()
             Threading.Thread.Sleep(20)
@@ -85,7 +85,7 @@ Public MustInherit Class TestBase
 
     Protected Shared Sub CloseWindow(ByVal title As String)
         Application.OpenForms.Cast(Of Form)().First(Function(form) form.Text = title).Close()
-        Application_DoEvents()
+        DoEvents()
     End Sub
 
     ''' <summary>
@@ -93,7 +93,7 @@ Public MustInherit Class TestBase
     ''' </summary>
     Protected Shared Sub Raise(ByVal control As Control, ByVal method As String, ByVal args As EventArgs)
         control.GetType().GetMethod(method, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {args.GetType()}, Nothing).Invoke(control, {args})
-        Application_DoEvents()
+        DoEvents()
     End Sub
 
     Protected Shared Sub ClickLink(ByVal link As LinkLabel)
