@@ -62,17 +62,15 @@ Partial Public Class frmAddComments
         If ValidateForm() = False Then Return
 
         Dim sql As String
-        ' Jet reads #...# date literals as month/day/year, so the date is written in the invariant
-        ' culture.
         If Me._CommentId < 1 Then
             sql = "INSERT INTO Comments(MessageId, MessageSubject, Comments, SavedOn) Values(" & _
                     "'" & Replace(msgInfo.MessageId, "'", "''") & "', " & _
                     "'" & msgInfo.Subject.Replace("'", "''") & "', " & _
                     "'" & Me.txtComments.Text.Replace("'", "''") & "', " & _
-                    "#" & Date.Now.ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "#" & _
+                    "#" & JetDate(Date.Now) & "#" & _
                     ")"
         Else
-            sql = "Update Comments SET Comments='" & Me.txtComments.Text.Replace("'", "''") & "', UpdatedOn=#" & Date.Now.ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "# Where CommentId=" & Me._CommentId
+            sql = "Update Comments SET Comments='" & Me.txtComments.Text.Replace("'", "''") & "', UpdatedOn=#" & JetDate(Date.Now) & "# Where CommentId=" & Me._CommentId
         End If
         ' The message property is written only after the database reports at least one affected
         ' row, so a failed save leaves both stores unchanged and the dialog open.

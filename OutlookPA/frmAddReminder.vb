@@ -161,21 +161,19 @@ Public Class frmAddReminder
         _EntryId = UpdateReminder(_EntryId, txtTitle.Text, txtDetails.Text, dtStart, dtEndTime, chkActive.Checked, chkAllDay.Checked)
         Application.DoEvents()
         Dim sSQL As String
-        ' Jet reads #...# date literals as month/day/year, so they are written in the invariant
-        ' culture whatever the regional setting.
         If _ReminderId < 1 Then
             Application.DoEvents()
             sSQL = "INSERT INTO Reminders(MessageId, MessageSubject, ReminderSubject, ReminderDetails, ReminderStartTime, bActive, CreatedOn, bALLDayEvent, ReminderEndTime, EntryID) Values ("
-            sSQL += "'" & msgInfo.MessageId.Replace("'", "''") & "', '" & msgInfo.Subject.Replace("'", "''") & "', '" & txtTitle.Text.Replace("'", "''") & "', '" & txtDetails.Text.Replace("'", "''") & "', #" & dtStart.ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "#, " & IIf(chkActive.Checked = True, 1, 0) & ", #" & Date.Now.ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "#, " & IIf(chkAllDay.Checked = True, 1, 0) & ", #" & dtEndTime.ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "#, '" & _EntryId.Replace("'", "''") & "')"
+            sSQL += "'" & msgInfo.MessageId.Replace("'", "''") & "', '" & msgInfo.Subject.Replace("'", "''") & "', '" & txtTitle.Text.Replace("'", "''") & "', '" & txtDetails.Text.Replace("'", "''") & "', #" & JetDate(dtStart) & "#, " & IIf(chkActive.Checked = True, 1, 0) & ", #" & JetDate(Date.Now) & "#, " & IIf(chkAllDay.Checked = True, 1, 0) & ", #" & JetDate(dtEndTime) & "#, '" & _EntryId.Replace("'", "''") & "')"
         Else
             sSQL = "UPDATE Reminders " & _
                 "SET ReminderSubject='" & txtTitle.Text.Replace("'", "''") & "'" & _
                     ", ReminderDetails='" & txtDetails.Text.Replace("'", "''") & "'" & _
-                    ", ReminderStartTime=#" & dtStart.ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "#" & _
+                    ", ReminderStartTime=#" & JetDate(dtStart) & "#" & _
                     ", bActive=" & IIf(chkActive.Checked = True, 1, 0) & _
-                    ", ModifiedOn=#" & Date.Now.ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "#" & _
+                    ", ModifiedOn=#" & JetDate(Date.Now) & "#" & _
                     ", bALLDayEvent=" & IIf(chkAllDay.Checked = True, 1, 0) & _
-                    ", ReminderEndTime=#" & dtEndTime.ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture) & "#" & _
+                    ", ReminderEndTime=#" & JetDate(dtEndTime) & "#" & _
                     ", EntryID='" & _EntryId.Replace("'", "''") & "' "
             ' A start moved into the future clears the sent flags so the reminder can fire again.
             If CDate(dtDate.Value.ToShortDateString & " " & cmbTime.Text) > Now Then

@@ -112,6 +112,14 @@ Module mdlGeneral
         Return sTime
     End Function
 
+    ''' <summary>
+    ''' The text of a #...# date literal. Jet reads it as month/day/year, so it is written in the
+    ''' invariant culture whatever the regional setting.
+    ''' </summary>
+    Public Function JetDate(ByVal value As Date) As String
+        Return value.ToString("MM/dd/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture)
+    End Function
+
     Public Sub AddToLog(ByVal entryType As LOG_TYPE, ByVal logText As String, Optional ByVal ex As Exception = Nothing)
         If bEnableLog = False Then Exit Sub
 
