@@ -125,7 +125,7 @@ Module mdlGeneral
 
         Dim sMethodName As String = ""
 
-        Dim oStackTrace As New System.Diagnostics.StackTrace(True)
+        Dim oStackTrace As New System.Diagnostics.StackTrace()
         ' Frame 0 is this method, so frame 1 is the caller whose name goes into the entry.
         Dim oStackFrame As System.Diagnostics.StackFrame = oStackTrace.GetFrame(1)
 

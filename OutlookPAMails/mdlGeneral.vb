@@ -38,7 +38,7 @@ Module mdlGeneral
 
         Dim methodName As String = ""
 
-        Dim trace As New System.Diagnostics.StackTrace(True)
+        Dim trace As New System.Diagnostics.StackTrace()
         Dim frame As System.Diagnostics.StackFrame = trace.GetFrame(1)
         Dim method As System.Reflection.MethodInfo = frame.GetMethod
         methodName = method.Name
